@@ -1121,6 +1121,27 @@ namespace AxFAENGINELib6 {
         }
         
         /// <summary>
+        /// Mono's AxHost hosts no ActiveX control, so there the control is created here, runs
+        /// windowless, and its events are joined through its connection point, as
+        /// ConnectionPointCookie does on Windows.
+        /// </summary>
+        protected override void CreateHandle() {
+            if ((System.Type.GetType("Mono.Runtime") == null)) {
+                base.CreateHandle();
+                return;
+            }
+            if ((ocx == null)) {
+                ocx = new FAENGINELib6.Eng();
+                CreateSink();
+                System.Guid riid = typeof(FAENGINELib6._DFAEngineEvents).GUID;
+                System.Runtime.InteropServices.ComTypes.IConnectionPoint connectionPoint;
+                ((System.Runtime.InteropServices.ComTypes.IConnectionPointContainer)(ocx)).FindConnectionPoint(ref riid, out connectionPoint);
+                int adviseCookie;
+                connectionPoint.Advise(eventMulticaster, out adviseCookie);
+            }
+        }
+        
+        /// <summary>
         /// This is called by the multicaster when the control fires the event. Sender and event
         /// arguments are passed through unchanged, and nothing happens when there are no
         /// subscribers.
