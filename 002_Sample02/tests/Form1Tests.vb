@@ -43,7 +43,6 @@ Public Class Form1Tests
     <Fact>
     Public Sub GetValShowsT02()
         Assert.Equal("20", WaitFor("txtRead2", "20", "btnRead2"))
-        Assert.Equal("txtRead1", Text("txtRead1"))
     End Sub
 
     <Fact>

@@ -726,8 +726,12 @@ namespace FAENGINELib6 {
             if (string.IsNullOrEmpty(fileName) || !File.Exists(Resolve(fileName))) {
                 return Fail(ErrFileMissing, "File missing: " + fileName);
             }
-            Process.Start(editor, "\"" + Resolve(fileName) + "\"");
-            return true;
+            try {
+                Process.Start(editor, "\"" + Resolve(fileName) + "\"");
+                return true;
+            } catch (System.ComponentModel.Win32Exception exception) {
+                return Fail(ErrFileMissing, "Can't start the tag editor " + editor + ": " + exception.Message);
+            }
         }
 
         public bool IsLicensed() {
