@@ -575,8 +575,7 @@ namespace AxFAENGINELib6 {
             if ((ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("WriteErrorLog", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            bool WriteErrorLog = this.ocx.WriteErrorLog(title, message);
-            return WriteErrorLog;
+            return this.ocx.WriteErrorLog(title, message);
         }
         
         /// <summary>
@@ -587,16 +586,14 @@ namespace AxFAENGINELib6 {
             if ((ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("ReadVal", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            bool ReadVal = this.ocx.ReadVal(tagPath, ref value);
-            return ReadVal;
+            return this.ocx.ReadVal(tagPath, ref value);
         }
         
         public virtual bool WriteVal(string tagPath, object value) {
             if ((ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("WriteVal", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            bool WriteVal = this.ocx.WriteVal(tagPath, value);
-            return WriteVal;
+            return this.ocx.WriteVal(tagPath, value);
         }
         
         /// <summary>
@@ -607,8 +604,7 @@ namespace AxFAENGINELib6 {
             if ((ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("get_Value", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            object get_Value = this.ocx.get_Value(tagPath);
-            return get_Value;
+            return this.ocx.get_Value(tagPath);
         }
         
         public virtual void set_Value(string tagPath, object param0) {
@@ -636,16 +632,14 @@ namespace AxFAENGINELib6 {
             if ((ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("StartAccessTimeLog", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            bool StartAccessTimeLog = this.ocx.StartAccessTimeLog(fileName, logNum);
-            return StartAccessTimeLog;
+            return this.ocx.StartAccessTimeLog(fileName, logNum);
         }
         
         public virtual bool ExecuteTagEditer(string fileName) {
             if ((ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("ExecuteTagEditer", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            bool ExecuteTagEditer = this.ocx.ExecuteTagEditer(fileName);
-            return ExecuteTagEditer;
+            return this.ocx.ExecuteTagEditer(fileName);
         }
         
         /// <summary>
@@ -659,7 +653,6 @@ namespace AxFAENGINELib6 {
             }
             object[] paramsArray = new object[1];
             paramsArray[0] = System.Reflection.Missing.Value;
-            object[] aPIOverloadArguments = paramsArray;
             System.Type targetType = typeof(FAENGINELib6._DFAEngine);
             // GetMethod by name alone needs _DFAEngine to declare exactly one Connect. An overload
             // there would make this throw AmbiguousMatchException.
@@ -667,8 +660,7 @@ namespace AxFAENGINELib6 {
             // Invoke returns the boxed result, and the cast unboxes it. Exceptions thrown by the
             // control arrive wrapped in TargetInvocationException, unlike the direct-call overload
             // below.
-            bool Connect = ((bool)(method.Invoke(ocx, aPIOverloadArguments)));
-            return Connect;
+            return ((bool)(method.Invoke(ocx, paramsArray)));
         }
         
         /// <summary>
@@ -679,8 +671,7 @@ namespace AxFAENGINELib6 {
             if ((ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("Connect", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            bool Connect = this.ocx.Connect(unitName);
-            return Connect;
+            return this.ocx.Connect(unitName);
         }
         
         /// <summary>
@@ -692,19 +683,16 @@ namespace AxFAENGINELib6 {
             }
             object[] paramsArray1 = new object[1];
             paramsArray1[0] = System.Reflection.Missing.Value;
-            object[] aPIOverloadArguments1 = paramsArray1;
             System.Type targetType1 = typeof(FAENGINELib6._DFAEngine);
             System.Reflection.MethodInfo method1 = targetType1.GetMethod("DisConnect");
-            bool DisConnect = ((bool)(method1.Invoke(ocx, aPIOverloadArguments1)));
-            return DisConnect;
+            return ((bool)(method1.Invoke(ocx, paramsArray1)));
         }
         
         public virtual bool DisConnect(object unitName) {
             if ((ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("DisConnect", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            bool DisConnect = this.ocx.DisConnect(unitName);
-            return DisConnect;
+            return this.ocx.DisConnect(unitName);
         }
         
         /// <summary>
@@ -716,19 +704,16 @@ namespace AxFAENGINELib6 {
             }
             object[] paramsArray2 = new object[1];
             paramsArray2[0] = System.Reflection.Missing.Value;
-            object[] aPIOverloadArguments2 = paramsArray2;
             System.Type targetType2 = typeof(FAENGINELib6._DFAEngine);
             System.Reflection.MethodInfo method2 = targetType2.GetMethod("LoadFile");
-            bool LoadFile = ((bool)(method2.Invoke(ocx, aPIOverloadArguments2)));
-            return LoadFile;
+            return ((bool)(method2.Invoke(ocx, paramsArray2)));
         }
         
         public virtual bool LoadFile(object fileName) {
             if ((ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("LoadFile", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            bool LoadFile = this.ocx.LoadFile(fileName);
-            return LoadFile;
+            return this.ocx.LoadFile(fileName);
         }
         
         /// <summary>
@@ -740,67 +725,58 @@ namespace AxFAENGINELib6 {
             }
             object[] paramsArray3 = new object[1];
             paramsArray3[0] = System.Reflection.Missing.Value;
-            object[] aPIOverloadArguments3 = paramsArray3;
             System.Type targetType3 = typeof(FAENGINELib6._DFAEngine);
             System.Reflection.MethodInfo method3 = targetType3.GetMethod("SaveFile");
-            bool SaveFile = ((bool)(method3.Invoke(ocx, aPIOverloadArguments3)));
-            return SaveFile;
+            return ((bool)(method3.Invoke(ocx, paramsArray3)));
         }
         
         public virtual bool SaveFile(object fileName) {
             if ((ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("SaveFile", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            bool SaveFile = this.ocx.SaveFile(fileName);
-            return SaveFile;
+            return this.ocx.SaveFile(fileName);
         }
         
         public virtual bool AddUnit(string parmStr) {
             if ((ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("AddUnit", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            bool AddUnit = this.ocx.AddUnit(parmStr);
-            return AddUnit;
+            return this.ocx.AddUnit(parmStr);
         }
         
         public virtual bool DelUnit(string unitName) {
             if ((ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("DelUnit", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            bool DelUnit = this.ocx.DelUnit(unitName);
-            return DelUnit;
+            return this.ocx.DelUnit(unitName);
         }
         
         public virtual bool AddFolder(string unitName, string parmStr) {
             if ((ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("AddFolder", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            bool AddFolder = this.ocx.AddFolder(unitName, parmStr);
-            return AddFolder;
+            return this.ocx.AddFolder(unitName, parmStr);
         }
         
         public virtual bool DelFolder(string unitName, string folderName) {
             if ((ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("DelFolder", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            bool DelFolder = this.ocx.DelFolder(unitName, folderName);
-            return DelFolder;
+            return this.ocx.DelFolder(unitName, folderName);
         }
         
         public virtual bool AddTag(string unitName, string folderName, string parmStr) {
             if ((ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("AddTag", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            bool AddTag = this.ocx.AddTag(unitName, folderName, parmStr);
-            return AddTag;
+            return this.ocx.AddTag(unitName, folderName, parmStr);
         }
         
         public virtual bool DelTag(string unitName, string folderName, string tagName) {
             if ((ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("DelTag", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            bool DelTag = this.ocx.DelTag(unitName, folderName, tagName);
-            return DelTag;
+            return this.ocx.DelTag(unitName, folderName, tagName);
         }
         
         /// <summary>
@@ -812,8 +788,7 @@ namespace AxFAENGINELib6 {
             if ((ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("ReadVals", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            bool ReadVals = this.ocx.ReadVals(count, tagPaths, ref values, ref results);
-            return ReadVals;
+            return this.ocx.ReadVals(count, tagPaths, ref values, ref results);
         }
         
         /// <summary>
@@ -824,8 +799,7 @@ namespace AxFAENGINELib6 {
             if ((ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("WriteVals", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            bool WriteVals = this.ocx.WriteVals(count, tagPaths, values, ref results);
-            return WriteVals;
+            return this.ocx.WriteVals(count, tagPaths, values, ref results);
         }
         
         /// <summary>
@@ -839,19 +813,16 @@ namespace AxFAENGINELib6 {
             object[] paramsArray4 = new object[2];
             paramsArray4[0] = System.Reflection.Missing.Value;
             paramsArray4[1] = System.Reflection.Missing.Value;
-            object[] aPIOverloadArguments4 = paramsArray4;
             System.Type targetType4 = typeof(FAENGINELib6._DFAEngine);
             System.Reflection.MethodInfo method4 = targetType4.GetMethod("AliveTest");
-            bool AliveTest = ((bool)(method4.Invoke(ocx, aPIOverloadArguments4)));
-            return AliveTest;
+            return ((bool)(method4.Invoke(ocx, paramsArray4)));
         }
         
         public virtual bool AliveTest(object unitName, object folderName) {
             if ((ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("AliveTest", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            bool AliveTest = this.ocx.AliveTest(unitName, folderName);
-            return AliveTest;
+            return this.ocx.AliveTest(unitName, folderName);
         }
         
         /// <summary>
@@ -864,19 +835,16 @@ namespace AxFAENGINELib6 {
             object[] paramsArray5 = new object[2];
             paramsArray5[0] = System.Reflection.Missing.Value;
             paramsArray5[1] = System.Reflection.Missing.Value;
-            object[] aPIOverloadArguments5 = paramsArray5;
             System.Type targetType5 = typeof(FAENGINELib6._DFAEngine);
             System.Reflection.MethodInfo method5 = targetType5.GetMethod("ReadRefresh");
-            bool ReadRefresh = ((bool)(method5.Invoke(ocx, aPIOverloadArguments5)));
-            return ReadRefresh;
+            return ((bool)(method5.Invoke(ocx, paramsArray5)));
         }
         
         public virtual bool ReadRefresh(object unitName, object folderName) {
             if ((ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("ReadRefresh", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            bool ReadRefresh = this.ocx.ReadRefresh(unitName, folderName);
-            return ReadRefresh;
+            return this.ocx.ReadRefresh(unitName, folderName);
         }
         
         /// <summary>
@@ -889,19 +857,16 @@ namespace AxFAENGINELib6 {
             object[] paramsArray6 = new object[2];
             paramsArray6[0] = System.Reflection.Missing.Value;
             paramsArray6[1] = System.Reflection.Missing.Value;
-            object[] aPIOverloadArguments6 = paramsArray6;
             System.Type targetType6 = typeof(FAENGINELib6._DFAEngine);
             System.Reflection.MethodInfo method6 = targetType6.GetMethod("WriteRefresh");
-            bool WriteRefresh = ((bool)(method6.Invoke(ocx, aPIOverloadArguments6)));
-            return WriteRefresh;
+            return ((bool)(method6.Invoke(ocx, paramsArray6)));
         }
         
         public virtual bool WriteRefresh(object unitName, object folderName) {
             if ((ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("WriteRefresh", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            bool WriteRefresh = this.ocx.WriteRefresh(unitName, folderName);
-            return WriteRefresh;
+            return this.ocx.WriteRefresh(unitName, folderName);
         }
         
         /// <summary>
@@ -913,19 +878,16 @@ namespace AxFAENGINELib6 {
             }
             object[] paramsArray7 = new object[1];
             paramsArray7[0] = System.Reflection.Missing.Value;
-            object[] aPIOverloadArguments7 = paramsArray7;
             System.Type targetType7 = typeof(FAENGINELib6._DFAEngine);
             System.Reflection.MethodInfo method7 = targetType7.GetMethod("StartUpdate");
-            bool StartUpdate = ((bool)(method7.Invoke(ocx, aPIOverloadArguments7)));
-            return StartUpdate;
+            return ((bool)(method7.Invoke(ocx, paramsArray7)));
         }
         
         public virtual bool StartUpdate(object unitName) {
             if ((ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("StartUpdate", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            bool StartUpdate = this.ocx.StartUpdate(unitName);
-            return StartUpdate;
+            return this.ocx.StartUpdate(unitName);
         }
         
         /// <summary>
@@ -937,27 +899,23 @@ namespace AxFAENGINELib6 {
             }
             object[] paramsArray8 = new object[1];
             paramsArray8[0] = System.Reflection.Missing.Value;
-            object[] aPIOverloadArguments8 = paramsArray8;
             System.Type targetType8 = typeof(FAENGINELib6._DFAEngine);
             System.Reflection.MethodInfo method8 = targetType8.GetMethod("StopUpdate");
-            bool StopUpdate = ((bool)(method8.Invoke(ocx, aPIOverloadArguments8)));
-            return StopUpdate;
+            return ((bool)(method8.Invoke(ocx, paramsArray8)));
         }
         
         public virtual bool StopUpdate(object unitName) {
             if ((ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("StopUpdate", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            bool StopUpdate = this.ocx.StopUpdate(unitName);
-            return StopUpdate;
+            return this.ocx.StopUpdate(unitName);
         }
         
         public virtual int GetFolderCount(string unitName) {
             if ((ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("GetFolderCount", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            int GetFolderCount = this.ocx.GetFolderCount(unitName);
-            return GetFolderCount;
+            return this.ocx.GetFolderCount(unitName);
         }
         
         /// <summary>
@@ -967,24 +925,21 @@ namespace AxFAENGINELib6 {
             if ((ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("GetFolderName", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            string GetFolderName = this.ocx.GetFolderName(unitName, folderId);
-            return GetFolderName;
+            return this.ocx.GetFolderName(unitName, folderId);
         }
         
         public virtual string GetFolderParam(string unitName, string folderName) {
             if ((ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("GetFolderParam", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            string GetFolderParam = this.ocx.GetFolderParam(unitName, folderName);
-            return GetFolderParam;
+            return this.ocx.GetFolderParam(unitName, folderName);
         }
         
         public virtual int GetUnitCount() {
             if ((ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("GetUnitCount", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            int GetUnitCount = this.ocx.GetUnitCount();
-            return GetUnitCount;
+            return this.ocx.GetUnitCount();
         }
         
         /// <summary>
@@ -994,34 +949,29 @@ namespace AxFAENGINELib6 {
             if ((ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("GetUnitName", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            string GetUnitName = this.ocx.GetUnitName(unitId);
-            return GetUnitName;
+            return this.ocx.GetUnitName(unitId);
         }
         
         public virtual string GetUnitParam(string unitName) {
             if ((ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("GetUnitParam", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            string GetUnitParam = this.ocx.GetUnitParam(unitName);
-            return GetUnitParam;
+            return this.ocx.GetUnitParam(unitName);
         }
         
         public virtual double GetUnitState(string unitName) {
             if ((ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("GetUnitState", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            // The interop result is converted explicitly to double, which is the type this wrapper
-            // exposes.
-            double GetUnitState = ((double)(this.ocx.GetUnitState(unitName)));
-            return GetUnitState;
+            // The control's int result widens to double, the type this wrapper exposes.
+            return this.ocx.GetUnitState(unitName);
         }
         
         public virtual int GetTagCount(string unitName, string folderName) {
             if ((ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("GetTagCount", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            int GetTagCount = this.ocx.GetTagCount(unitName, folderName);
-            return GetTagCount;
+            return this.ocx.GetTagCount(unitName, folderName);
         }
         
         /// <summary>
@@ -1031,48 +981,42 @@ namespace AxFAENGINELib6 {
             if ((ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("GetTagName", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            string GetTagName = this.ocx.GetTagName(unitName, folderName, tagId);
-            return GetTagName;
+            return this.ocx.GetTagName(unitName, folderName, tagId);
         }
         
         public virtual string GetTagParam(string unitName, string folderName, string tagName) {
             if ((ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("GetTagParam", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            string GetTagParam = this.ocx.GetTagParam(unitName, folderName, tagName);
-            return GetTagParam;
+            return this.ocx.GetTagParam(unitName, folderName, tagName);
         }
         
         public virtual object GetVal(string tagPath) {
             if ((ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("GetVal", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            object GetVal = this.ocx.GetVal(tagPath);
-            return GetVal;
+            return this.ocx.GetVal(tagPath);
         }
         
         public virtual bool SetVal(string tagPath, object value) {
             if ((ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("SetVal", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            bool SetVal = this.ocx.SetVal(tagPath, value);
-            return SetVal;
+            return this.ocx.SetVal(tagPath, value);
         }
         
         public virtual string GetTagAddress(string unitName, string folderName, string tagName) {
             if ((ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("GetTagAddress", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            string GetTagAddress = this.ocx.GetTagAddress(unitName, folderName, tagName);
-            return GetTagAddress;
+            return this.ocx.GetTagAddress(unitName, folderName, tagName);
         }
         
         public virtual bool IsLicensed() {
             if ((ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("IsLicensed", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            bool IsLicensed = this.ocx.IsLicensed();
-            return IsLicensed;
+            return this.ocx.IsLicensed();
         }
         
         public virtual void AboutBox() {
