@@ -8,9 +8,9 @@ namespace AxFAENGINELib6 {
     [System.Windows.Forms.AxHost.ClsidAttribute("{5785d986-4c86-4792-8623-bbd1a1590cbb}")]
     public class AxEng : System.Windows.Forms.AxHost {
         /// <summary>
-        /// This is set only in AttachInterfaces. It stays null until the control's handle exists,
-        /// or if the cast there failed. While it is null, every property and method below throws
-        /// InvalidActiveXStateException instead of reaching the control.
+        /// This is set in AttachInterfaces, or in CreateHandle under Mono. It stays null until the
+        /// control's handle exists, or if the cast there failed. While it is null, every property
+        /// and method below throws InvalidActiveXStateException instead of reaching the control.
         /// </summary>
         private FAENGINELib6._DFAEngine ocx;
         
@@ -607,11 +607,11 @@ namespace AxFAENGINELib6 {
             return this.ocx.get_Value(tagPath);
         }
         
-        public virtual void set_Value(string tagPath, object param0) {
+        public virtual void set_Value(string tagPath, object value) {
             if ((ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("set_Value", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            this.ocx.set_Value(tagPath, param0);
+            this.ocx.set_Value(tagPath, value);
         }
         
         public virtual void ClearAll() {

@@ -546,8 +546,8 @@ namespace FAENGINELib6 {
             return WriteVal(tagPath, value);
         }
 
-        public void set_Value(string tagPath, object param0) {
-            WriteVal(tagPath, param0);
+        public void set_Value(string tagPath, object value) {
+            WriteVal(tagPath, value);
         }
 
         private bool Paths(int count, object tagPaths, out string[] paths) {

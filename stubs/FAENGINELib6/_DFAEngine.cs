@@ -23,7 +23,7 @@ namespace FAENGINELib6 {
         bool ReadVal(string tagPath, ref object value);
         bool WriteVal(string tagPath, object value);
         object get_Value(string tagPath);
-        void set_Value(string tagPath, object param0);
+        void set_Value(string tagPath, object value);
         void ClearAll();
         void StopAccessTimeLog();
         bool StartAccessTimeLog(string fileName, int logNum);
