@@ -14,8 +14,6 @@ End Sub
 	Application.Run(My.Forms.Form1)
 End Sub
 
-#Region "Form1.vb"
-
    Private Sub AxEng1_ValueChanged(ByVal sender As Object, ByVal e As AxFAENGINELib6._DFAEngineEvents_ValueChangedEvent) Handles AxEng1.ValueChanged
        Dim strTag as String = e.tagPath
 
@@ -43,7 +41,5 @@ End Sub
        End If
 
    End Sub
-
-#End Region
 
 End Class
