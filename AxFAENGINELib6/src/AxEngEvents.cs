@@ -164,58 +164,47 @@ namespace AxFAENGINELib6 {
         }
         
         public virtual void EndAccessTimeLog(string fileName) {
-            _DFAEngineEvents_EndAccessTimeLogEvent endaccesstimelogEvent = new _DFAEngineEvents_EndAccessTimeLogEvent(fileName);
-            this.parent.RaiseOnEndAccessTimeLog(this.parent, endaccesstimelogEvent);
+            this.parent.RaiseOnEndAccessTimeLog(this.parent, new _DFAEngineEvents_EndAccessTimeLogEvent(fileName));
         }
         
         public virtual void ValueChanged(string tagPath, object value) {
-            _DFAEngineEvents_ValueChangedEvent valuechangedEvent = new _DFAEngineEvents_ValueChangedEvent(tagPath, value);
-            this.parent.RaiseOnValueChanged(this.parent, valuechangedEvent);
+            this.parent.RaiseOnValueChanged(this.parent, new _DFAEngineEvents_ValueChangedEvent(tagPath, value));
         }
         
         public virtual void ErrorOccured(int errCode, string errMessage) {
-            _DFAEngineEvents_ErrorOccuredEvent erroroccuredEvent = new _DFAEngineEvents_ErrorOccuredEvent(errCode, errMessage);
-            this.parent.RaiseOnErrorOccured(this.parent, erroroccuredEvent);
+            this.parent.RaiseOnErrorOccured(this.parent, new _DFAEngineEvents_ErrorOccuredEvent(errCode, errMessage));
         }
         
         public virtual void ValueStateChanged(string tagPath, int state) {
-            _DFAEngineEvents_ValueStateChangedEvent valuestatechangedEvent = new _DFAEngineEvents_ValueStateChangedEvent(tagPath, state);
-            this.parent.RaiseOnValueStateChanged(this.parent, valuestatechangedEvent);
+            this.parent.RaiseOnValueStateChanged(this.parent, new _DFAEngineEvents_ValueStateChangedEvent(tagPath, state));
         }
         
         public virtual void ValueOverLimit(string tagPath, object value) {
-            _DFAEngineEvents_ValueOverLimitEvent valueoverlimitEvent = new _DFAEngineEvents_ValueOverLimitEvent(tagPath, value);
-            this.parent.RaiseOnValueOverLimit(this.parent, valueoverlimitEvent);
+            this.parent.RaiseOnValueOverLimit(this.parent, new _DFAEngineEvents_ValueOverLimitEvent(tagPath, value));
         }
         
         public virtual void ValueRapidChanged(string tagPath, object value) {
-            _DFAEngineEvents_ValueRapidChangedEvent valuerapidchangedEvent = new _DFAEngineEvents_ValueRapidChangedEvent(tagPath, value);
-            this.parent.RaiseOnValueRapidChanged(this.parent, valuerapidchangedEvent);
+            this.parent.RaiseOnValueRapidChanged(this.parent, new _DFAEngineEvents_ValueRapidChangedEvent(tagPath, value));
         }
         
         public virtual void ValueInitialize(string tagPath, object value) {
-            _DFAEngineEvents_ValueInitializeEvent valueinitializeEvent = new _DFAEngineEvents_ValueInitializeEvent(tagPath, value);
-            this.parent.RaiseOnValueInitialize(this.parent, valueinitializeEvent);
+            this.parent.RaiseOnValueInitialize(this.parent, new _DFAEngineEvents_ValueInitializeEvent(tagPath, value));
         }
         
         public virtual void ValueRefresh(string tagPath, object value) {
-            _DFAEngineEvents_ValueRefreshEvent valuerefreshEvent = new _DFAEngineEvents_ValueRefreshEvent(tagPath, value);
-            this.parent.RaiseOnValueRefresh(this.parent, valuerefreshEvent);
+            this.parent.RaiseOnValueRefresh(this.parent, new _DFAEngineEvents_ValueRefreshEvent(tagPath, value));
         }
         
         public virtual void ValueBitOn(string tagPath, object value) {
-            _DFAEngineEvents_ValueBitOnEvent valuebitonEvent = new _DFAEngineEvents_ValueBitOnEvent(tagPath, value);
-            this.parent.RaiseOnValueBitOn(this.parent, valuebitonEvent);
+            this.parent.RaiseOnValueBitOn(this.parent, new _DFAEngineEvents_ValueBitOnEvent(tagPath, value));
         }
         
         public virtual void ValueBitOff(string tagPath, object value) {
-            _DFAEngineEvents_ValueBitOffEvent valuebitoffEvent = new _DFAEngineEvents_ValueBitOffEvent(tagPath, value);
-            this.parent.RaiseOnValueBitOff(this.parent, valuebitoffEvent);
+            this.parent.RaiseOnValueBitOff(this.parent, new _DFAEngineEvents_ValueBitOffEvent(tagPath, value));
         }
         
         public virtual void StateChanged(string unitName, int state) {
-            _DFAEngineEvents_StateChangedEvent statechangedEvent = new _DFAEngineEvents_StateChangedEvent(unitName, state);
-            this.parent.RaiseOnStateChanged(this.parent, statechangedEvent);
+            this.parent.RaiseOnStateChanged(this.parent, new _DFAEngineEvents_StateChangedEvent(unitName, state));
         }
     }
 }
