@@ -181,15 +181,14 @@ namespace FAENGINELib6 {
         // The units an optional unit name selects: all of them when it is left out.
         private bool SelectUnits(object unitName, out List<Item> selected) {
             Item unit;
-            selected = units.ToList();
+            selected = new List<Item>();
             if (Omitted(unitName)) {
-                return true;
-            }
-            selected.Clear();
-            if (!Find(units, Convert.ToString(unitName), ErrUnknownUnit, "unit", out unit)) {
+                selected.AddRange(units);
+            } else if (Find(units, Convert.ToString(unitName), ErrUnknownUnit, "unit", out unit)) {
+                selected.Add(unit);
+            } else {
                 return false;
             }
-            selected.Add(unit);
             return true;
         }
 
